@@ -1,0 +1,17 @@
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Linq;
+
+namespace RalteZo.Utilities.AppDomainUtils
+{
+    public class EnviromentVariables
+    {
+        public static Dictionary<string, string> GetEnvironmentVariables()
+        {
+            return Environment.GetEnvironmentVariables()
+               .Cast<DictionaryEntry>()
+               .ToDictionary(kvp => (string)kvp.Key, kvp => (string)kvp.Value);
+        }
+    }
+}

@@ -1,0 +1,9 @@
+namespace RalteZo.Utilities
+{
+    public enum CopyPropertiesMode
+    {
+        PropertyName,
+        PropertyMatchAttribute,
+        PropertyNameAndMathAttribute
+    }
+}

@@ -1,0 +1,8 @@
+namespace RalteZo.Utilities.XMLUtils
+{
+    public enum ReadResult
+    {
+        Success,
+        Failed
+    }
+}

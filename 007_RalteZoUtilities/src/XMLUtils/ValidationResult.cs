@@ -1,0 +1,8 @@
+namespace RalteZo.Utilities.XMLUtils
+{
+    public enum ValidationResult
+    {
+        Success,
+        Failed
+    }
+}

@@ -1,0 +1,23 @@
+using RalteZo.ItemShared;
+using RalteZo.MassUtilities;
+using RalteZo.PlugInSettings;
+using RalteZo.Revit.FramingDimensioning.Classes.Library.Batch;
+using RalteZo.Revit.FramingDimensioning.Classes.Library.Entities;
+using RalteZo.StackManipulation;
+using RalteZo.Wpf.Extensions;
+using System.Windows;
+using System.Windows.Controls;
+using System.Windows.Markup;
+using System.Windows.Media.Animation;
+
+namespace RalteZo.Revit.FramingExtensions4D.Classes.Library.View {
+    /// <summary>
+    /// Interaction logic for MultiSelectWindow.xaml
+    /// </summary>
+    public partial class MultiSelectWindow : Window {
+        public MultiSelectWindow() {
+            RalteZo.Wpf.Preload.Preloader.Load();
+            this.InitializeComponent();
+        }
+    }
+}

@@ -1,0 +1,13 @@
+using System.Windows;
+using System.Windows.Controls;
+
+namespace RalteZo.Revit.FramingExtensions4D.Classes.Library.View {
+    /// <summary>
+    /// Interaction logic for NewAndDeleteButtonControlVertical.xaml
+    /// </summary>
+    public partial class NewAndDeleteButtonControlVertical : UserControl {
+        public NewAndDeleteButtonControlVertical() {
+            this.InitializeComponent();
+        }
+    }
+}

@@ -1,0 +1,20 @@
+using RalteZo.Revit.FramingExtensions4D.Forms.FramingDimensioning.UI.ViewModels;
+
+using GongSolutions.Wpf.DragDrop;
+
+using System.Windows.Controls;
+
+namespace RalteZo.Revit.FramingExtensions4D.Forms.FramingDimensioning.UI.Views;
+/// <summary>
+/// Interaction logic for MeasureRuleCommonSettingsView.xaml
+/// </summary>
+public partial class MeasureRuleCommonSettingsView : UserControl
+{
+    public MeasureRuleCommonSettingsView()
+    {
+        InitializeComponent();
+
+        DragDrop.SetIsDragSource(OrderedMeasureDetails, true);
+        DragDrop.SetIsDropTarget(OrderedMeasureDetails, true);
+    }
+}

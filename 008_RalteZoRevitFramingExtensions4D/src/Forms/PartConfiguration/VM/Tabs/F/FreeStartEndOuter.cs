@@ -1,0 +1,22 @@
+using RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.View;
+using Ac.Mui;
+
+namespace RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.VM.Tabs.F;
+
+public class FreeStartEndOuter : MouseMoveChangeImageTabBase
+{
+    public FreeStartEndOuter()
+    {
+        TAG = "PartEndConnectionSettingsTab";
+        DisplayName = Localization.GetString("globalCaptionStartEndConnectionOuterSheathing");
+        BaseImagePath = "pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\PartConfiguration\\Resources\\Images\\Tabs\\EndConnection\\Start-End-Connection-Outer\\";
+        BaseImageName = "EndConnectionTree_Tab2";
+        SetDefaultImages();
+
+    }
+
+    public void RefreshTabImages(SheathingConfigurationVM settings)
+    {
+        
+    }
+}

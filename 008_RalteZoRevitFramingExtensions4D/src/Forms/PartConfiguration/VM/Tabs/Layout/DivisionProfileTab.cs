@@ -1,0 +1,37 @@
+using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
+
+namespace RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.VM.Tabs.Layout;
+
+public class DivisionProfileInnerTabProvider : MouseMoveChangeImageTabBase
+{
+    public DivisionProfileInnerTabProvider()
+    {
+        TAG = "DivisionProfileTab";
+        DisplayName = FramingLocalizationUtils.GetString("globalCaptionInnerSheating", "");
+        BaseImagePath = "pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\PartConfiguration\\Resources\\Images\\Tabs\\SheathingLayout\\";
+        BaseImageName = "Sheathing_LayoutTree_Tab1";
+        SetDefaultImages();
+    }
+
+    public void RefreshTabImages(SheathingConfigurationVM settings)
+    {
+        
+    }
+}
+
+public class DivisionProfileOuterTabProvider : MouseMoveChangeImageTabBase
+{
+    public DivisionProfileOuterTabProvider()
+    {
+        TAG = "DivisionProfileTab";
+        DisplayName = FramingLocalizationUtils.GetString("globalCaptionOuterSheating", "");
+        BaseImagePath = "pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\PartConfiguration\\Resources\\Images\\Tabs\\SheathingLayout\\";
+        BaseImageName = "Sheathing_LayoutTree_Tab2";
+        SetDefaultImages();
+    }
+
+    public void RefreshTabImages(SheathingConfigurationVM settings)
+    {
+        
+    }
+}

@@ -1,0 +1,12 @@
+using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
+
+namespace RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.VM.Tabs;
+
+public class TreeWindowTab : TreeViewTabProviderBase
+{
+    public TreeWindowTab(string displayName, string tag)
+    {
+        TAG = tag;
+        DisplayName = displayName;
+    }
+}

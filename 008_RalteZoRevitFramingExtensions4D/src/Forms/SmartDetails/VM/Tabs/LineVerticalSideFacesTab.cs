@@ -1,0 +1,19 @@
+using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
+using RalteZo.Revit.FramingExtensions4D.Classes.Analytic;
+using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
+using RalteZo.Wpf.Extensions.EventsHandlers.WeakAction;
+using RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.Resources;
+
+namespace RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.VM.Tabs
+{
+    public  class LineVerticalSideFacesTab : MouseMoveChangeImageTabBase
+    {
+        public LineVerticalSideFacesTab(WeakAction<TreeViewTabProviderWithAddRemove> addTabAction, WeakAction<TreeViewTabProviderWithAddRemove> removeTabAction, WeakFunc<bool> canAddTab, WeakFunc<bool> canRemoveTab) : base(addTabAction, removeTabAction, canAddTab, canRemoveTab)
+        {
+            TAG = "LineVerticalSideFacesTab";
+            TabInnerImage = $"pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\SmartDetails\\Resources\\Images\\Tabs\\{LocalizedFileNameProvider.GetLocalizedFileName("LineBasedVerticalSideFaces_Tab1_2D_X.png")}";
+        }
+
+
+    }
+}

@@ -1,0 +1,19 @@
+using System.Runtime.InteropServices;
+using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
+using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
+using RalteZo.Wpf.Extensions.EventsHandlers.WeakAction;
+
+namespace RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.VM.Tabs
+{
+    public class PointSideFacesTab : MouseMoveChangeImageTabBase
+    {
+        [DllImport("gdi32.dll")]
+        public static extern bool DeleteObject(nint hObject);
+
+        public PointSideFacesTab(WeakAction<TreeViewTabProviderWithAddRemove> addTabAction, WeakAction<TreeViewTabProviderWithAddRemove> removeTabAction, WeakFunc<bool> canAddTab, WeakFunc<bool> canRemoveTab) : base(addTabAction, removeTabAction, canAddTab, canRemoveTab)
+        {
+            TAG = "PointSideFacesTab"; 
+            TabInnerImage = $"pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\SmartDetails\\Resources\\Images\\Tabs\\{LocalizedFileNameProvider.GetLocalizedFileName(@"PointSideFacesTree_Tab1_2D_X.png")}"; 
+        }
+    }
+}

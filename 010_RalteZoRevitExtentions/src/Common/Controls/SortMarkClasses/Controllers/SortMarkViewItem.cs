@@ -1,0 +1,27 @@
+using System;
+using System.Windows.Controls;
+using RalteZo.Revit.Extentions.Common.Controls.SortMarkClasses.UserControls;
+
+namespace RalteZo.Revit.Extentions.Common.Controls.SortMarkClasses.Controllers;
+
+public class SortMarkViewItem
+{
+	#region Properties
+
+
+	public string CurrentMark { get; set; }
+	public string NewMark { get; set; }
+	public string SortMarkId { get; set; }
+	public string LastSortMarkId { get; set; }
+	public string CalculatedSortMarkId { get; set; }
+	public string LastCalculatedSortMarkId { get; set; }
+
+
+	#endregion
+
+	public override string ToString()
+	{
+		return $"CurrentMark : {CurrentMark}, New Mark : {NewMark}, Sort Mark Id : {SortMarkId}, Last Sort Mark Id : {LastSortMarkId}, Calculated Index : {CalculatedSortMarkId}, Last Calculated Index : {LastCalculatedSortMarkId}";
+	}
+
+}

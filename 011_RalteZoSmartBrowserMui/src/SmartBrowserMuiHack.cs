@@ -1,0 +1,6 @@
+namespace RalteZo.SmartBrowser.Mui;
+
+public class SmartBrowserMuiHack
+{
+    public SmartBrowserMuiHack() { return; }
+}
