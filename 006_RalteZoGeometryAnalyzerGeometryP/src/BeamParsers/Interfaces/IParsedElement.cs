@@ -1,0 +1,6 @@
+namespace RalteZo.GeometryAnalyzer.GeometryParsers.BeamParsers.Interfaces
+{
+    public interface IParsedElement
+    {
+    }
+}

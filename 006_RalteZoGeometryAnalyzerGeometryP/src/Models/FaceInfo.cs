@@ -1,0 +1,6 @@
+namespace RalteZo.GeometryAnalyzer.Models
+{
+    public class FaceInfo
+    {
+    }
+}
