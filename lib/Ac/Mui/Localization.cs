@@ -1,0 +1,60 @@
+using System.Globalization;
+using System.Reflection;
+using System.Resources;
+
+namespace Ac.Mui;
+
+/// <summary>
+/// Looks texts up by code in the string tables that ship with this library. English is the
+/// neutral table; any other language falls back to it.
+/// </summary>
+public static class Localization
+{
+    private static readonly ResourceManager Strings = new("Ac.Mui.Strings", typeof(Localization).Assembly);
+
+    /// <summary>The current language, as a culture name ("en", "de", ...).</summary>
+    public static string Language { get; set; } = "en";
+
+    public static string GetString(string code) => GetString(code, null);
+
+    /// <summary>
+    /// The text for the code in the current language, else in English, else the default value,
+    /// else the code itself.
+    /// </summary>
+    public static string GetString(string code, string defaultValue)
+    {
+        string text = null;
+        if (!string.IsNullOrEmpty(code))
+        {
+            try
+            {
+                text = Strings.GetString(code, GetCulture());
+            }
+            catch (MissingManifestResourceException)
+            {
+            }
+        }
+        if (!string.IsNullOrEmpty(text))
+            return text;
+        return string.IsNullOrEmpty(defaultValue) ? code : defaultValue;
+    }
+
+    /// <summary>
+    /// The overload that the parts call with their own assembly; the texts of every part live in
+    /// one table, so the assembly and the flags do not change the lookup.
+    /// </summary>
+    public static string GetString(Assembly assembly, string code, string defaultValue, CultureInfo culture, bool flag1, bool flag2)
+        => GetString(code, defaultValue);
+
+    private static CultureInfo GetCulture()
+    {
+        try
+        {
+            return CultureInfo.GetCultureInfo(string.IsNullOrWhiteSpace(Language) ? "en" : Language);
+        }
+        catch (CultureNotFoundException)
+        {
+            return CultureInfo.InvariantCulture;
+        }
+    }
+}
