@@ -1,7 +1,5 @@
-using RalteZo.Revit.FramingExtensions4D.Classes.IM;
 using RalteZo.Revit.FramingExtensions4D.Classes.WorkShop;
 using RalteZo.Revit.FramingExtensions4D.Extentions;
-using RalteZo.Revit.FramingExtensions4D.Plugin;
 using Autodesk.Revit.DB;
 
 namespace RalteZo.Revit.SmartAssemblies.TMP

@@ -1,0 +1,5 @@
+namespace RalteZo.Revit.FramingExtensions4D.Classes.WorkShop.SmartTags;
+
+public class TaggingConfiguration
+{
+}
