@@ -1,0 +1,44 @@
+using System.ComponentModel;
+using System.Runtime.CompilerServices;
+using RalteZo.CommonControls.UI.TreeConfiguration.Classes.Interfaces;
+
+namespace RalteZo.CommonControls.UI.TreeConfiguration.Classes;
+
+/// <summary>A tab of the settings tree: its tag, caption, pictures and the data its template shows.</summary>
+public class TreeViewTabProviderBase : ITreeViewTabProvider, INotifyPropertyChanged
+{
+    private string _tabInnerImage;
+    private string _tabOutterImage;
+    private bool _tabOutterImageVisible = true;
+
+    public event PropertyChangedEventHandler PropertyChanged;
+
+    public string TAG { get; set; }
+    public string DisplayName { get; set; }
+    public string GroupBoxDisplayName { get; set; }
+    public object Data { get; set; }
+
+    public string TabInnerImage
+    {
+        get => _tabInnerImage;
+        set => Set(ref _tabInnerImage, value);
+    }
+
+    public string TabOutterImage
+    {
+        get => _tabOutterImage;
+        set => Set(ref _tabOutterImage, value);
+    }
+
+    public bool TabOutterImageVisible
+    {
+        get => _tabOutterImageVisible;
+        set => Set(ref _tabOutterImageVisible, value);
+    }
+
+    protected void Set<T>(ref T field, T value, [CallerMemberName] string name = null)
+    {
+        field = value;
+        PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(name));
+    }
+}
