@@ -1,17 +1,14 @@
-using System.ComponentModel;
-using System.Runtime.CompilerServices;
 using RalteZo.CommonControls.UI.TreeConfiguration.Classes.Interfaces;
+using RalteZo.Wpf.Extensions.Base;
 
 namespace RalteZo.CommonControls.UI.TreeConfiguration.Classes;
 
 /// <summary>A tab of the settings tree: its tag, caption, pictures and the data its template shows.</summary>
-public class TreeViewTabProviderBase : ITreeViewTabProvider, INotifyPropertyChanged
+public class TreeViewTabProviderBase : NotifyBase, ITreeViewTabProvider
 {
     private string _tabInnerImage;
     private string _tabOutterImage;
     private bool _tabOutterImageVisible = true;
-
-    public event PropertyChangedEventHandler PropertyChanged;
 
     public string TAG { get; set; }
     public string DisplayName { get; set; }
@@ -34,11 +31,5 @@ public class TreeViewTabProviderBase : ITreeViewTabProvider, INotifyPropertyChan
     {
         get => _tabOutterImageVisible;
         set => Set(ref _tabOutterImageVisible, value);
-    }
-
-    protected void Set<T>(ref T field, T value, [CallerMemberName] string name = null)
-    {
-        field = value;
-        PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(name));
     }
 }
