@@ -1,7 +1,6 @@
 using System;
 using System.Windows.Input;
 using System.Xml.Serialization;
-using RalteZo.CollectionExtensions;
 using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
 using RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.View;
 using RalteZo.Wpf.Extensions.Base;
@@ -53,6 +52,10 @@ public class MouseMoveChangeImageTabBase : TreeViewTabProviderWithAddRemove
     public MouseMoveChangeImageTabBase(WeakAction<TreeViewTabProviderWithAddRemove> addTabAction, WeakAction<TreeViewTabProviderWithAddRemove> removeTabAction) : base(addTabAction, removeTabAction) 
     {
 
+    }
+
+    public MouseMoveChangeImageTabBase(WeakAction<TreeViewTabProviderWithAddRemove> addTabAction, WeakAction<TreeViewTabProviderWithAddRemove> removeTabAction, WeakFunc<bool> canAddTab, WeakFunc<bool> canRemoveTab) : base(addTabAction, removeTabAction, canAddTab, canRemoveTab)
+    {
     }
 
     public void SetDefaultImages()

@@ -1,8 +1,7 @@
 using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
-using RalteZo.Revit.FramingExtensions4D.Classes.Analytic;
 using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
+using RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.VM.Tabs;
 using RalteZo.Wpf.Extensions.EventsHandlers.WeakAction;
-using RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.Resources;
 
 namespace RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.VM.Tabs
 {

@@ -1,8 +1,6 @@
 using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
-using RalteZo.Revit.FramingExtensions4D.Classes.Analytic;
-using RalteZo.Revit.FramingExtensions4D.Classes.Repository;
 using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
-using RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.Resources;
+using RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.VM.Tabs;
 using RalteZo.Wpf.Extensions.EventsHandlers.WeakAction;
 using System;
 using System.Runtime.InteropServices;

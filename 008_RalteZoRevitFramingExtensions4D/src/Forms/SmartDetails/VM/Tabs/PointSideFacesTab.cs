@@ -1,6 +1,7 @@
 using System.Runtime.InteropServices;
 using RalteZo.CommonControls.UI.TreeConfiguration.Classes;
 using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
+using RalteZo.Revit.FramingExtensions4D.Forms.PartConfiguration.VM.Tabs;
 using RalteZo.Wpf.Extensions.EventsHandlers.WeakAction;
 
 namespace RalteZo.Revit.FramingExtensions4D.Forms.SmartDetails.VM.Tabs
