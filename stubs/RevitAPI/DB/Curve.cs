@@ -13,4 +13,6 @@ public abstract class Curve
     public XYZ GetEndPoint(int index) => _endPoints[index];
 
     public virtual double Length => _endPoints[0].DistanceTo(_endPoints[1]);
+
+    public Reference GetEndPointReference(int index) => new(GetEndPoint(index));
 }

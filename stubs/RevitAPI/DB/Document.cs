@@ -18,4 +18,6 @@ public class Document
     public Element GetElement(ElementId id) => id is not null && _elements.TryGetValue(id, out var element) ? element : null;
 
     internal IEnumerable<Element> Elements => _elements.Values;
+
+    public Autodesk.Revit.Creation.Document Create => new(this);
 }

@@ -14,4 +14,6 @@ public class Element
     public ElementId Id { get; }
 
     public virtual string Name { get; set; } = "";
+
+    public Location Location { get; set; }
 }
