@@ -1,3 +1,4 @@
+using System.IO;
 using Ac.Mui;
 
 namespace RalteZo.Revit.FramingExtensions4D.Classes.Utils;
