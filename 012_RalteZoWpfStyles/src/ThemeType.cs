@@ -1,0 +1,7 @@
+namespace RalteZo.Wpf.Styles;
+
+internal enum ThemeType
+{
+    Light,
+    Dark
+}
