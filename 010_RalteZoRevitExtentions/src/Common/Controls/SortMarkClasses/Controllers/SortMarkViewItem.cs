@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Controls;
-using RalteZo.Revit.Extentions.Common.Controls.SortMarkClasses.UserControls;
 
 namespace RalteZo.Revit.Extentions.Common.Controls.SortMarkClasses.Controllers;
 
