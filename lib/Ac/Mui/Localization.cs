@@ -1,6 +1,7 @@
 using System.Globalization;
 using System.Reflection;
 using System.Resources;
+using System.Windows.Forms;
 
 namespace Ac.Mui;
 
@@ -45,6 +46,18 @@ public static class Localization
     /// </summary>
     public static string GetString(Assembly assembly, string code, string defaultValue, CultureInfo culture, bool flag1, bool flag2)
         => GetString(code, defaultValue);
+
+    /// <summary>
+    /// Gives the control and each of its children whose Tag holds a code the text for that code;
+    /// a code with no text leaves the control's text as it is.
+    /// </summary>
+    public static void SetControlsText(Control control)
+    {
+        if (control.Tag is string code && code.Length > 0)
+            control.Text = GetString(code, control.Text);
+        foreach (Control child in control.Controls)
+            SetControlsText(child);
+    }
 
     private static CultureInfo GetCulture()
     {
