@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using RalteZo.Utilities.SerializationUtils;
-using RalteZo.Utilities.Extentions;
 
 namespace RalteZo.Utilities.AppDomainUtils
 {
