@@ -4,6 +4,8 @@ namespace Ac.Gui.Controls;
 
 public static class HttpLinkLauncher
 {
-    /// <summary>Opens the link in the system's browser.</summary>
-    public static void OpenLink(string url) => Process.Start(new ProcessStartInfo(url) { UseShellExecute = true })?.Dispose();
+    /// <summary>Opens the link in the system's browser (through xdg-open outside Windows).</summary>
+    public static void OpenLink(string url) => Process.Start(Environment.OSVersion.Platform == PlatformID.Win32NT
+        ? new ProcessStartInfo(url) { UseShellExecute = true }
+        : new ProcessStartInfo("xdg-open", $"\"{url}\"") { UseShellExecute = false })?.Dispose();
 }
