@@ -1,0 +1,16 @@
+using System.ComponentModel;
+
+namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.DefaultConfig;
+
+public class Config
+{
+    public enum ConfigurationType
+    {
+        [Description("None")] NONE,
+        Wood,
+        WoodLog,
+        Siding,
+        VerticalSiding,
+        Batting
+    }
+}
