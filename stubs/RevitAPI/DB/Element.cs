@@ -1,7 +1,7 @@
 // Stand-in for Revit's API (not Revit): an element that lives in an in-memory Document.
 namespace Autodesk.Revit.DB;
 
-public class Element
+public partial class Element
 {
     public Element(Document document)
     {
