@@ -1,4 +1,3 @@
-using RalteZo.Revit.FramingExtensions4D.Classes.FramingDimensioning.Utils;
 using RalteZo.Revit.FramingExtensions4D.Classes.Utils;
 using Autodesk.Revit.DB;
 

@@ -1,8 +1,4 @@
 using RalteZo.Revit.FramingExtensions4D.Annotations;
-using RalteZo.Revit.FramingExtensions4D.Classes.FramingDimensioning.Utils;
-using RalteZo.Revit.FramingExtensions4D.Forms.Element;
-using RalteZo.Revit.FramingExtensions4D.Forms.SingleRun;
-using Ac.Productivity4D.Framing.Forms.Resources;
 using System.ComponentModel;
 using System.Linq;
 using System.Text;

@@ -1,7 +1,6 @@
 using RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.Opening.OpeningModel.Configurations;
 using RalteZo.Utilities;
 using Autodesk.Revit.UI;
-using static RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.Common.JoinedOpening.JoinedOpeningsDividingSettings;
 
 namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.DefaultConfig.OpeningModel.JoinedOpening
 {

@@ -1,0 +1,3 @@
+namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses;
+
+public enum FrameHostType { WallFrame, FloorFrame, RoofFrame }

@@ -1,0 +1,3 @@
+namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.ParamDictionaries;
+
+public enum DimensionElementsInViewPosition { Front, Back, Sides }

@@ -1,0 +1,3 @@
+namespace RalteZo.Revit.FramingExtensions4D.FramingJoins;
+
+public enum FrameEndType { _0Y2X }
