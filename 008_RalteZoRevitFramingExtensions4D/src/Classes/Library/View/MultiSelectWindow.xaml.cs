@@ -1,9 +1,3 @@
-using RalteZo.ItemShared;
-using RalteZo.MassUtilities;
-using RalteZo.PlugInSettings;
-using RalteZo.Revit.FramingDimensioning.Classes.Library.Batch;
-using RalteZo.Revit.FramingDimensioning.Classes.Library.Entities;
-using RalteZo.StackManipulation;
 using RalteZo.Wpf.Extensions;
 using System.Windows;
 using System.Windows.Controls;

@@ -1,4 +1,3 @@
-using RalteZo.StackManipulation;
 using System.Windows;
 using System.Windows.Controls;
 

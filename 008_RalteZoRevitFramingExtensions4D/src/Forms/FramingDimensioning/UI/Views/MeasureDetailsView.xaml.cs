@@ -1,6 +1,5 @@
 using RalteZo.Common.UI.ViewInitialization;
 using RalteZo.Revit.FramingExtensions4D.Forms.FramingDimensioning.UI.ViewModels;
-using RalteZo.Wpf.Behaviours.Extentions.Utils;
 using RalteZo.Wpf.Preload;
 
 using System.Windows;

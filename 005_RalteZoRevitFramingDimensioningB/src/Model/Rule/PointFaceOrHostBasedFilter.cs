@@ -1,0 +1,8 @@
+namespace RalteZo.Revit.FramingDimensioning.BusinessLogic.Model.Rule;
+
+public enum PointFaceOrHostBasedFilter
+{
+    All,
+    OnlyFaceBased,
+    OnlyHosted
+}

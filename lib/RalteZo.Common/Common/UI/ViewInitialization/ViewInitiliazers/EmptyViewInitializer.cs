@@ -1,0 +1,11 @@
+using System.Windows;
+
+namespace RalteZo.Common.UI.ViewInitialization.ViewInitiliazers;
+
+/// <summary>Leaves the window as it is.</summary>
+public class EmptyViewInitializer : IViewInitializer
+{
+    public void InitializeView(Window window)
+    {
+    }
+}
