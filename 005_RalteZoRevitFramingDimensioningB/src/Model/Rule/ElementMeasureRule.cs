@@ -4,5 +4,6 @@ namespace RalteZo.Revit.FramingDimensioning.BusinessLogic.Model.Rule;
 
 public class ElementMeasureRule
 {
+    [System.Xml.Serialization.XmlIgnore]
     public DimensionType DimensionType { get; set; }
 }
