@@ -12,7 +12,8 @@ using Localization = Ac.Mui.Localization;
 
 namespace RalteZo.Tests.Part008;
 
-[Collection("Part008 GLOBAL_STATE")]
+// The pictures read GLOBAL_STATE: these tests share the collection of the tests that change it.
+[Collection("GLOBAL_STATE")]
 public class ConfigurationTabsTests
 {
     private const string Resources = "pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\PartConfiguration\\Resources\\";
@@ -115,6 +116,3 @@ public class ConfigurationTabsTests
         Assert.False(tab.RemoveTabCommand.CanExecute(null));
     }
 }
-
-[CollectionDefinition("Part008 GLOBAL_STATE", DisableParallelization = true)]
-public class GlobalStateCollection;
