@@ -1,7 +1,6 @@
 Imports Ac.Revit.Menu
 Imports RalteZo.Revit.Extentions
 Imports RalteZo.Revit.TrussRT.Commands
-Imports RalteZo.Truss.AssemblyTT
 
 Namespace Menu
 
