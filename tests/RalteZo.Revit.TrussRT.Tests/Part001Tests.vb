@@ -1,6 +1,8 @@
 Public Class Part001Tests
 
     Private Shared Function Start(product As ProductType, Optional application As UIControlledApplication = Nothing) As UIControlledApplication
+        ' Product information that fails to load would open the modal error box: fail here instead.
+        Assert.NotNull(CurrentComponent.Component)
         application = If(application, New UIControlledApplication(New ControlledApplication With {.Product = product}))
         Assert.Equal(Result.Succeeded, New App().OnStartup(application))
         Return application
@@ -27,7 +29,7 @@ Public Class Part001Tests
                       "Roof Truss Design Settings", "-", "Element Mark Configuration", "-", "Modify Roof Truss Type Parameters",
                       "Modify Floor Truss Type Parameters", "-", "E-Help (Web)", "About " & component.DisplayName}, Entries(items(0)))
         Const copy = "Copy/Array/AutoArray Roof/Floor Truss"
-        Assert.Equal({"AutoCopy Two Trusses", copy}, Entries(items(1)).Skip(14))
+        Assert.Equal({"AutoCopy Two Trusses", copy}, Entries(items(1)).Skip(12))
         Assert.Contains(copy, Entries(items(2)))
         Dim shop = Entries(items(3))
         Assert.Equal({"Calculate Truss Volume", "Export to CNC"}, {shop.First(), shop.Last()})
