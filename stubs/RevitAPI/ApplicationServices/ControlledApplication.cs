@@ -8,4 +8,6 @@ public class ControlledApplication
     public IDictionary<string, string> GetLibraryPaths() => new Dictionary<string, string>(_libraryPaths);
 
     public void SetLibraryPaths(IDictionary<string, string> paths) => _libraryPaths = new Dictionary<string, string>(paths);
+
+    public ProductType Product { get; set; }
 }
