@@ -5,13 +5,19 @@ using Xunit;
 
 namespace RalteZo.Tests.Part008;
 
+[CollectionDefinition("Part008AppData", DisableParallelization = true)]
+public class Part008AppDataCollection;
+
+/// <summary>Points ApplicationData (XDG_CONFIG_HOME) at a temporary folder while no other test runs.</summary>
+[Collection("Part008AppData")]
 public class DimensionConfigurationMainViewModelTests
 {
     [Fact]
     public void LoadReadsTheConfigurationsRulesAndNoneWithoutAFile()
     {
         string home = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME");
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName);
+        string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder);
         try
         {
             ApplicationData.SerializeXml(new List<ElementMeasureRule> { new(), new() }, "Walls.xml");
@@ -27,6 +33,7 @@ public class DimensionConfigurationMainViewModelTests
         finally
         {
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home);
+            Directory.Delete(folder, true);
         }
     }
 }

@@ -1,7 +1,5 @@
 using RalteZo.CommonControls.UI.DisplayModel;
 using RalteZo.Revit.FramingDimensioning.BusinessLogic.Model.Rule;
-using RalteZo.Common.Model;
-using Ac.Productivity4D.Framing.Forms.Resources;
 using AcUiLocalization = Ac.Mui.Localization;
 using System.Collections.ObjectModel;
 using System.Windows;
