@@ -22,7 +22,7 @@ public class MeasurerTests
         new DimensionType(doc);
         var beam = new Element(doc) { Location = new LocationCurve(Line.CreateBound(new XYZ(1, 2, 3), new XYZ(4, 6, 3))) };
         var measurer = new SingleElementMeasurerGeneric(new DocumentContainer(new UIDocument(doc) { ActiveView = active }),
-            new ElementMeasureRule { DimensionType = type }, new DimensionTypesRepository(doc), withView ? given : null);
+            new ElementMeasureRule { DimensionType = new() { Id = type.Id.Value } }, new DimensionTypesRepository(doc), withView ? given : null);
 
         var dimension = Assert.Single(measurer.Measure(beam));
         Assert.Equal(5, dimension.Value.Value, 9);

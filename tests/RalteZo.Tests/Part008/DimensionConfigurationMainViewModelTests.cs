@@ -20,7 +20,7 @@ public class DimensionConfigurationMainViewModelTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder);
         try
         {
-            ApplicationData.SerializeXml(new List<ElementMeasureRule> { new(), new() }, "Walls.xml");
+            ApplicationData.SerializeXml(new List<ElementMeasureRule> { new() { DimensionType = new() { Id = 7 } }, new() }, "Walls.xml");
             var walls = new DimensionConfigurationMainViewModel("Walls");
             var roofs = new DimensionConfigurationMainViewModel("Roofs");
 
@@ -28,6 +28,7 @@ public class DimensionConfigurationMainViewModelTests
             roofs.Load();
 
             Assert.Equal(2, walls.MeasureRules.Count);
+            Assert.Equal(7, walls.MeasureRules[0].DimensionType.Id);
             Assert.Empty(roofs.MeasureRules);
         }
         finally

@@ -4,5 +4,5 @@ namespace RalteZo.Revit.FramingDimensioning.DataAccess.Repositories;
 
 public class DimensionTypesRepository(Document document)
 {
-    public DimensionType GetDimensionType(ElementId id) => document.GetElement(id) as DimensionType;
+    public DimensionType GetDimensionType(long id) => document.GetElement(new ElementId(id)) as DimensionType;
 }

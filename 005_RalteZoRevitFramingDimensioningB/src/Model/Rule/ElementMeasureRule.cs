@@ -1,9 +1,6 @@
-using Autodesk.Revit.DB;
-
 namespace RalteZo.Revit.FramingDimensioning.BusinessLogic.Model.Rule;
 
 public class ElementMeasureRule
 {
-    [System.Xml.Serialization.XmlIgnore]
-    public DimensionType DimensionType { get; set; }
+    public DimensionTypeInfo DimensionType { get; set; }
 }
