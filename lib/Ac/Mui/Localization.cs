@@ -24,17 +24,7 @@ public static class Localization
     /// </summary>
     public static string GetString(string code, string defaultValue)
     {
-        string text = null;
-        if (!string.IsNullOrEmpty(code))
-        {
-            try
-            {
-                text = Strings.GetString(code, GetCulture());
-            }
-            catch (MissingManifestResourceException)
-            {
-            }
-        }
+        string text = string.IsNullOrEmpty(code) ? null : Strings.GetString(code, GetCulture());
         if (!string.IsNullOrEmpty(text))
             return text;
         return string.IsNullOrEmpty(defaultValue) ? code : defaultValue;
