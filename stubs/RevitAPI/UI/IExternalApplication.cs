@@ -10,7 +10,5 @@ public interface IExternalApplication
 
 public enum Result
 {
-    Failed = -1,
     Succeeded = 0,
-    Cancelled = 1,
 }

@@ -3,16 +3,14 @@ using System.Drawing;
 
 namespace Autodesk.Revit.UI;
 
-public abstract class RibbonItem(string name, string itemText)
+public abstract class RibbonItem(string itemText)
 {
-    public string Name { get; } = name;
-
     public string ItemText { get; set; } = itemText;
 
     public bool Enabled { get; set; } = true;
 }
 
-public abstract class RibbonButton(ButtonData data) : RibbonItem(data.Name, data.Text)
+public abstract class RibbonButton(ButtonData data) : RibbonItem(data.Text)
 {
     public Image Image { get; set; } = data.Image;
 

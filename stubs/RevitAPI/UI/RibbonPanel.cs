@@ -5,8 +5,6 @@ public class RibbonPanel(string name)
 {
     private readonly List<RibbonItem> _items = [];
 
-    public string Name { get; } = name;
-
     public string Title { get; set; } = name;
 
     public RibbonItem AddItem(RibbonItemData itemData)
