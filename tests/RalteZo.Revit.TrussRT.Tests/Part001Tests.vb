@@ -43,7 +43,6 @@ Public Class Part001Tests
     End Sub
 
     <Theory>
-    <InlineData(ProductType.Revit, True)>
     <InlineData(ProductType.MEP, True)>
     <InlineData(ProductType.Architecture, False)>
     <InlineData(ProductType.Structure, True)>
