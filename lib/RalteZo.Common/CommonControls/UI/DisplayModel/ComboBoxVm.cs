@@ -7,16 +7,11 @@ namespace RalteZo.CommonControls.UI.DisplayModel;
 /// <summary>The items a combo box offers and the one chosen.</summary>
 public class ComboBoxVm<T> : INotifyPropertyChanged
 {
-    private ObservableCollection<DisplayModel<T>> _availableItems = [];
-    private T _currentItem = default!;
+    private T _currentItem;
 
     public event PropertyChangedEventHandler? PropertyChanged;
 
-    public ObservableCollection<DisplayModel<T>> AvailableItems
-    {
-        get => _availableItems;
-        set => SetProperty(ref _availableItems, value);
-    }
+    public ObservableCollection<DisplayModel<T>> AvailableItems { get; set; }
 
     public virtual T CurrentItem
     {
@@ -26,12 +21,11 @@ public class ComboBoxVm<T> : INotifyPropertyChanged
 
     protected void OnPropertyChanged(string propertyName) => PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));
 
-    protected bool SetProperty<TValue>(ref TValue field, TValue value, [CallerMemberName] string propertyName = "")
+    protected void SetProperty<TValue>(ref TValue field, TValue value, [CallerMemberName] string propertyName = "")
     {
         if (EqualityComparer<TValue>.Default.Equals(field, value))
-            return false;
+            return;
         field = value;
         OnPropertyChanged(propertyName);
-        return true;
     }
 }
