@@ -2,7 +2,7 @@ using RalteZo.Revit.FramingExtensions4D.Classes.WorkShop;
 using RalteZo.Revit.SmartAssemblies.TMP;
 using Xunit;
 
-namespace RalteZo.Tests.Part008;
+namespace RalteZo.Tests.Part009;
 
 public class ViewTypeAbstarctUtilitiesTests
 {
