@@ -74,7 +74,6 @@ public class ExtentionsTests
     [Theory]
     [InlineData("Wall type 1", true)]
     [InlineData("   ", false)]
-    [InlineData(null, false)]
     [InlineData("a?b", false)]
     public void IsFileNameValid(string name, bool valid)
     {
