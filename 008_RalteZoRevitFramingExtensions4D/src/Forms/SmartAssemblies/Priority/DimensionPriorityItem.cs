@@ -23,6 +23,6 @@ public class DimensionPriorityItem : NotifyBase
     private bool _isSelected;
     private DimensionableItemType _item;
 
-    public bool IsSelected { get => _isSelected; set => Set(ref _isSelected, value); }
-    public DimensionableItemType Item { get => _item; set => Set(ref _item, value); }
+    public bool IsSelected { get => _isSelected; set => SetProperty(ref _isSelected, value); }
+    public DimensionableItemType Item { get => _item; set => SetProperty(ref _item, value); }
 }

@@ -1,16 +1,13 @@
 using System.Collections.ObjectModel;
-using System.ComponentModel;
-using System.Runtime.CompilerServices;
+using RalteZo.Wpf.Extensions.Base;
 
 namespace RalteZo.CommonControls.UI.DisplayModel;
 
 /// <summary>The items a combo box offers and the one chosen.</summary>
-public class ComboBoxVm<T> : INotifyPropertyChanged
+public class ComboBoxVm<T> : NotifyBase
 {
     private ObservableCollection<DisplayModel<T>> _availableItems = [];
     private T _currentItem = default!;
-
-    public event PropertyChangedEventHandler? PropertyChanged;
 
     public ObservableCollection<DisplayModel<T>> AvailableItems
     {
@@ -22,16 +19,5 @@ public class ComboBoxVm<T> : INotifyPropertyChanged
     {
         get => _currentItem;
         set => SetProperty(ref _currentItem, value);
-    }
-
-    protected void OnPropertyChanged(string propertyName) => PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));
-
-    protected bool SetProperty<TValue>(ref TValue field, TValue value, [CallerMemberName] string propertyName = "")
-    {
-        if (EqualityComparer<TValue>.Default.Equals(field, value))
-            return false;
-        field = value;
-        OnPropertyChanged(propertyName);
-        return true;
     }
 }

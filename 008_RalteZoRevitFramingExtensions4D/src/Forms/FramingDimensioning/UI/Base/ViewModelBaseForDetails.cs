@@ -1,15 +1,11 @@
-using System.ComponentModel;
+using RalteZo.Wpf.Extensions.Base;
 
 namespace RalteZo.Revit.FramingExtensions4D.Forms.FramingDimensioning.UI.Base;
 
 /// <summary>A dialog's view model: notifies its changes and tells its view to close with a result.</summary>
-public abstract class ViewModelBaseForDetails : INotifyPropertyChanged
+public abstract class ViewModelBaseForDetails : NotifyBase
 {
-    public event PropertyChangedEventHandler? PropertyChanged;
-
     public event Action<bool>? Close;
-
-    protected void OnPropertyChanged(string propertyName) => PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));
 
     public void CloseView(bool result) => Close?.Invoke(result);
 }

@@ -18,18 +18,18 @@ public class TreeViewTabProviderBase : NotifyBase, ITreeViewTabProvider
     public string TabInnerImage
     {
         get => _tabInnerImage;
-        set => Set(ref _tabInnerImage, value);
+        set => SetProperty(ref _tabInnerImage, value);
     }
 
     public string TabOutterImage
     {
         get => _tabOutterImage;
-        set => Set(ref _tabOutterImage, value);
+        set => SetProperty(ref _tabOutterImage, value);
     }
 
     public bool TabOutterImageVisible
     {
         get => _tabOutterImageVisible;
-        set => Set(ref _tabOutterImageVisible, value);
+        set => SetProperty(ref _tabOutterImageVisible, value);
     }
 }
