@@ -27,7 +27,6 @@ public class SmartAssembliesTreeTests
         Assert.Equal(["MainGeometry", "SmartDimensions", "DimensioningPriority", "NotePositioning"],
             vm.TreeNodes.Select(n => n.ImageResourceName.Replace(Pack + "Tree\\", "").Replace(".png", "")));
         Assert.Equal([6, 1, 1, 1], vm.TreeNodes.Select(n => n.TabsProvider.Count));
-        Assert.Same(sas, vm.Settings);
 
         Assert.Equal(Tabs + "CommonDimensioning.png", Tab<CommonDimensioningInViewTabProvider>(vm).TabInnerImage);
         Assert.Equal(Tabs + "DimensioningRulesTL.png", Tab<DimensioningRulesTabProvider>(vm).TabInnerImage);

@@ -2,9 +2,12 @@ using System.Collections.ObjectModel;
 
 namespace RalteZo.CommonControls.UI.TreeConfiguration.Classes;
 
-/// <summary>What the settings tree window shows: the nodes, and the settings that their tabs edit.</summary>
-public class TreeWindowVM(object settings)
+/// <summary>What the settings tree window shows: the nodes; the settings that their tabs edit are the subclass's.</summary>
+public class TreeWindowVM
 {
-    public object Settings { get; } = settings;
+    public TreeWindowVM(object settings)
+    {
+    }
+
     public ObservableCollection<TreeViewNodeProvider> TreeNodes { get; } = [];
 }
