@@ -159,6 +159,7 @@ public class TreeNodesInfoVMTests : IDisposable
     [InlineData("wall", "WindowFraming", StudType.HeaderStud, "WindowFraming_Header")]
     [InlineData("wall", "OpeningFraming", StudType.TopSupportHeaderStud, "WindowFraming_Header")]
     [InlineData("wall", "WindowFraming", StudType.BottomCripleStud, "WindowFraming_Bottom_Cripple_Studs")]
+    [InlineData("log", "WindowFraming", StudType.WallEndFEnd, "LogOpeningFrame")]
     [InlineData("floor", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
     [InlineData("floor", "DoorFraming", StudType.SillStud, "FloorWindowFraming_Sill")]
     [InlineData("floor", "DoorFraming", StudType.BottomCripleStud, "FloorDoorFraming")]
@@ -172,13 +173,6 @@ public class TreeNodesInfoVMTests : IDisposable
     public void GetPreviewImageByTagAndStudType(string config, string tag, StudType studType, string expected)
     {
         Assert.Equal(expected, Build(config).GetPreviewImage(tag, studType));
-    }
-
-    [Fact]
-    public void GetPreviewImageFallsBackToTheWindowNodesPreview()
-    {
-        var info = Build("wall");
-        Assert.Equal(info.WindowFraming.PreviewResourceImage, info.GetPreviewImage("WindowFraming", StudType.WallEndFEnd));
     }
 
     private class Tab : IRuleParameterExtendedProvider
