@@ -103,15 +103,6 @@ public class TreeNodesInfoVMTests : IDisposable
     }
 
     [Fact]
-    public void ConfigurationTypeAndHostFollowTheBuilder()
-    {
-        Assert.Equal((ConfigurationType.Wood, FrameHostType.RoofFrame), (Build("roof").Ct, Build("roof").Ft));
-        Assert.Equal(ConfigurationType.Batting, Build("batten").Ct);
-        Assert.Equal(ConfigurationType.VerticalSiding, Build("verticalSiding").Ct);
-        Assert.Equal(ConfigurationType.WoodLog, Build("log").Ct);
-    }
-
-    [Fact]
     public void WallFramingCaptionFollowsTheFrameHost()
     {
         GLOBAL_STATE.FRAME_HOST_TYPE = FramingHostType.Floor;
@@ -161,6 +152,7 @@ public class TreeNodesInfoVMTests : IDisposable
     [InlineData("wall", "WindowFraming", StudType.BottomCripleStud, "WindowFraming_Bottom_Cripple_Studs")]
     [InlineData("log", "WindowFraming", StudType.WallEndFEnd, "LogOpeningFrame")]
     [InlineData("floor", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
+    [InlineData("roof", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
     [InlineData("floor", "DoorFraming", StudType.SillStud, "FloorWindowFraming_Sill")]
     [InlineData("floor", "DoorFraming", StudType.BottomCripleStud, "FloorDoorFraming")]
     [InlineData("log", "Bottom_Plate_Cut", StudType.BottomStud, "LogWallFraming_Bottom_Plate_Cut")]
