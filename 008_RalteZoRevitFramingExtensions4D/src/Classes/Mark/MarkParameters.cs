@@ -9,8 +9,6 @@ public class MarkParameters
     public string? Mark { get; set; }
     public string? WoodGrade { get; set; }
 
-    public MarkParameters() { }
-
     public void Apply(Element element, bool applyFmWoodGrade = false)
     {
         FramingParameterUtils.SetParameterValue(element, "Mark", Mark);
