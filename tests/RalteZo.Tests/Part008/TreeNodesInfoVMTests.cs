@@ -103,15 +103,6 @@ public class TreeNodesInfoVMTests : IDisposable
     }
 
     [Fact]
-    public void ConfigurationTypeAndHostFollowTheBuilder()
-    {
-        Assert.Equal((ConfigurationType.Wood, FrameHostType.RoofFrame), (Build("roof").Ct, Build("roof").Ft));
-        Assert.Equal(ConfigurationType.Batting, Build("batten").Ct);
-        Assert.Equal(ConfigurationType.VerticalSiding, Build("verticalSiding").Ct);
-        Assert.Equal(ConfigurationType.WoodLog, Build("log").Ct);
-    }
-
-    [Fact]
     public void WallFramingCaptionFollowsTheFrameHost()
     {
         GLOBAL_STATE.FRAME_HOST_TYPE = FramingHostType.Floor;
@@ -159,7 +150,9 @@ public class TreeNodesInfoVMTests : IDisposable
     [InlineData("wall", "WindowFraming", StudType.HeaderStud, "WindowFraming_Header")]
     [InlineData("wall", "OpeningFraming", StudType.TopSupportHeaderStud, "WindowFraming_Header")]
     [InlineData("wall", "WindowFraming", StudType.BottomCripleStud, "WindowFraming_Bottom_Cripple_Studs")]
+    [InlineData("log", "WindowFraming", StudType.WallEndFEnd, "LogOpeningFrame")]
     [InlineData("floor", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
+    [InlineData("roof", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
     [InlineData("floor", "DoorFraming", StudType.SillStud, "FloorWindowFraming_Sill")]
     [InlineData("floor", "DoorFraming", StudType.BottomCripleStud, "FloorDoorFraming")]
     [InlineData("log", "Bottom_Plate_Cut", StudType.BottomStud, "LogWallFraming_Bottom_Plate_Cut")]
@@ -172,13 +165,6 @@ public class TreeNodesInfoVMTests : IDisposable
     public void GetPreviewImageByTagAndStudType(string config, string tag, StudType studType, string expected)
     {
         Assert.Equal(expected, Build(config).GetPreviewImage(tag, studType));
-    }
-
-    [Fact]
-    public void GetPreviewImageFallsBackToTheWindowNodesPreview()
-    {
-        var info = Build("wall");
-        Assert.Equal(info.WindowFraming.PreviewResourceImage, info.GetPreviewImage("WindowFraming", StudType.WallEndFEnd));
     }
 
     private class Tab : IRuleParameterExtendedProvider

@@ -1,15 +1,12 @@
 using System.Collections.ObjectModel;
-using System.ComponentModel;
-using System.Runtime.CompilerServices;
+using RalteZo.Wpf.Extensions.Base;
 
 namespace RalteZo.CommonControls.UI.DisplayModel;
 
 /// <summary>The items a combo box offers and the one chosen.</summary>
-public class ComboBoxVm<T> : INotifyPropertyChanged
+public class ComboBoxVm<T> : NotifyBase
 {
     private T _currentItem;
-
-    public event PropertyChangedEventHandler? PropertyChanged;
 
     public ObservableCollection<DisplayModel<T>> AvailableItems { get; set; }
 
@@ -17,15 +14,5 @@ public class ComboBoxVm<T> : INotifyPropertyChanged
     {
         get => _currentItem;
         set => SetProperty(ref _currentItem, value);
-    }
-
-    protected void OnPropertyChanged(string propertyName) => PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));
-
-    protected void SetProperty<TValue>(ref TValue field, TValue value, [CallerMemberName] string propertyName = "")
-    {
-        if (EqualityComparer<TValue>.Default.Equals(field, value))
-            return;
-        field = value;
-        OnPropertyChanged(propertyName);
     }
 }
