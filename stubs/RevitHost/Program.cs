@@ -1,7 +1,8 @@
 // Stand-in for the Revit host (not Revit): its part of loading an add-in, and no more. It reads an .addin manifest,
-// loads the add-in class, calls OnStartup with the Revit stand-in's UIControlledApplication, prints the ribbon that
-// the add-in built, and calls OnShutdown.
-//   usage: RevitHost <manifest.addin> [--product <ProductType>]   (the product is Revit by default)
+// sets the AppDomain values given with --domain (in Revit the suite's other add-ins set them), loads the add-in class,
+// calls OnStartup with the Revit stand-in's UIControlledApplication, prints the ribbon that the add-in built, and
+// calls OnShutdown.
+//   usage: RevitHost <manifest.addin> [--product <ProductType>] [--domain KEY=VALUE]...   (the product is Revit by default)
 using System.Reflection;
 using System.Xml.Linq;
 using Autodesk.Revit.ApplicationServices;
@@ -9,12 +10,15 @@ using Autodesk.Revit.UI;
 
 if (args.Length == 0)
 {
-    Console.Error.WriteLine("usage: RevitHost <manifest.addin> [--product <ProductType>]");
+    Console.Error.WriteLine("usage: RevitHost <manifest.addin> [--product <ProductType>] [--domain KEY=VALUE]...");
     return 2;
 }
 var manifest = Path.GetFullPath(args[0]);
 var option = Array.IndexOf(args, "--product");
 var product = option > 0 && option + 1 < args.Length ? (ProductType)Enum.Parse(typeof(ProductType), args[option + 1], true) : ProductType.Revit;
+for (var i = 1; i + 1 < args.Length; i++)
+    if (args[i] == "--domain" && args[i + 1].IndexOf('=') is var equals and > 0)
+        AppDomain.CurrentDomain.SetData(args[i + 1].Substring(0, equals), args[i + 1].Substring(equals + 1));
 var application = new UIControlledApplication(new ControlledApplication { Product = product });
 
 var started = new List<IExternalApplication>();

@@ -43,12 +43,29 @@ Public Class Part001Tests
     End Sub
 
     <Theory>
-    <InlineData(ProductType.MEP, True)>
-    <InlineData(ProductType.Architecture, False)>
+    <InlineData(ProductType.Architecture, True)>
+    <InlineData(ProductType.MEP, False)>
     <InlineData(ProductType.Structure, True)>
     <InlineData(ProductType.LT, False)>
     Public Sub OnlyAcceptedProductsGetAPanel(product As ProductType, panel As Boolean)
         Assert.Equal(panel, Start(product).RibbonTabNames.Any())
+    End Sub
+
+    <Fact>
+    Public Sub ANewerPublishedBuildAddsTheUpdateCommandAfterAbout()
+        Dim key = RalteZo.Revit.Extentions.AppVerCheckUtils.VersionCheck.VersionInfoUrlDomainKey
+        Dim file = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, CurrentPackage.Package.Definition.Id & " 99.0.0 https://example.invalid/truss-99" & vbLf)
+        Try
+            AppDomain.CurrentDomain.SetData(key, New Uri(file).AbsoluteUri)
+            Dim application = Start(ProductType.Revit)
+            Dim config = application.GetRibbonPanels(Assert.Single(application.RibbonTabNames)).Single().GetItems().First()
+            Assert.Equal({"About " & CurrentComponent.Component.DisplayName, "Update"}, Entries(config).Skip(12))
+            Assert.Equal("https://example.invalid/truss-99", Commands.cUpdate.UpdateUrl)
+        Finally
+            AppDomain.CurrentDomain.SetData(key, Nothing)
+            IO.File.Delete(file)
+        End Try
     End Sub
 
     <Fact>

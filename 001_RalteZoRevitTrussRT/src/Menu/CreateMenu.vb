@@ -1,6 +1,7 @@
 Imports Ac.Revit.Menu
 Imports RalteZo.Revit.Extentions
 Imports RalteZo.Revit.TrussRT.Commands
+Imports RalteZo.Truss.AssemblyTT
 
 Namespace Menu
 
@@ -76,7 +77,7 @@ Friend Class CreateMenu
                 End Try
                 ' updateUrl starts empty, and whatever it holds after this call is what the update
                 ' command receives.
-                Extentions.AppVerCheckUtils.VersionCheck.IsUpdateRequiredForCurrentBuild(appShortName, updateUrl, CurrentPackage.Package.Definition.Id, CurrentPackage.Package.VersionMinor, CurrentPackage.Package.Definition.VersionMajor, CurrentPackage.Package.VersionBuild)
+                IsUpdateAvailable = Extentions.AppVerCheckUtils.VersionCheck.IsUpdateRequiredForCurrentBuild(appShortName, updateUrl, CurrentPackage.Package.Definition.Id, CurrentPackage.Package.VersionMinor, CurrentPackage.Package.Definition.VersionMajor, CurrentPackage.Package.VersionBuild)
                 Commands.cUpdate.UpdateUrl = updateUrl
             End If
 
