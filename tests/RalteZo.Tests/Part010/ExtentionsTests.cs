@@ -40,7 +40,7 @@ public class ExtentionsTests
     public void AdditionalCalculatedParamInfosCarryGuidsNamesAndFlags()
     {
         var byConfig = AdditionalCalculatedParamInfoUtils.ConstructByConfigurationParamInfo();
-        Assert.Equal(("6D0E0173-3C21-4896-B996-9FB0F8EF743B", "Parameter by Configuration"), (byConfig.Uid, byConfig.Name));
+        Assert.Equal(("6D0E0173-3C21-4896-B996-9FB0F8EF743B", "<Select Predefined Configuration with Parameter>"), (byConfig.Uid, byConfig.Name));
         var createShared = AdditionalCalculatedParamInfoUtils.ConstructCreateSharedParamParamInfo();
         Assert.Equal(("9F2B2CB6-2F4E-4915-B0DB-F47B31083911", "<Create New Shared Parameter>"), (createShared.Uid, createShared.Name));
         var parameterInfo = AdditionalCalculatedParamInfoUtils.ConstructCreateSharedParamParameterInfo();
