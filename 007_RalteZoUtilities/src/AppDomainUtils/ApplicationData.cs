@@ -225,7 +225,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                         {
                             string outputNewFileName = Path.GetFileNameWithoutExtension(FileName) + i.ToString() +
                                                        Path.GetExtension(FileName);
-                            outputFinal = Path.Combine(Folder, outputNewFileName);
+                            outputFinal = Path.Combine(Folder, Path.GetDirectoryName(FileName), outputNewFileName);
                             i++;
                         } while (File.Exists(outputFinal));
                     }
@@ -237,7 +237,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                     {
                         string outputNewFileName = Path.GetFileNameWithoutExtension(FileName) + i.ToString() +
                                                    Path.GetExtension(FileName);
-                        outputFinal = Path.Combine(Folder, outputNewFileName);
+                        outputFinal = Path.Combine(Folder, Path.GetDirectoryName(FileName), outputNewFileName);
                         i++;
                     } while (File.Exists(outputFinal));
                 }
@@ -312,7 +312,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                         {
                             string outputNewFileName = Path.GetFileNameWithoutExtension(FileName) + i +
                                                        Path.GetExtension(FileName);
-                            outputFinal = Path.Combine(outputProductFolder, outputNewFileName);
+                            outputFinal = Path.Combine(outputProductFolder, Path.GetDirectoryName(FileName), outputNewFileName);
                             i++;
                         } while (File.Exists(outputFinal));
                     }
@@ -324,7 +324,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                     {
                         string outputNewFileName = Path.GetFileNameWithoutExtension(FileName) + i +
                                                    Path.GetExtension(FileName);
-                        outputFinal = Path.Combine(outputProductFolder, outputNewFileName);
+                        outputFinal = Path.Combine(outputProductFolder, Path.GetDirectoryName(FileName), outputNewFileName);
                         i++;
                     } while (File.Exists(outputFinal));
                 }
@@ -436,7 +436,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                         {
                             string outputNewFileName = Path.GetFileNameWithoutExtension(FileName) + i.ToString() +
                                                        Path.GetExtension(FileName);
-                            outputFinal = Path.Combine(folder, outputNewFileName);
+                            outputFinal = Path.Combine(folder, Path.GetDirectoryName(FileName), outputNewFileName);
                             i++;
                         } while (File.Exists(outputFinal));
                     }
@@ -448,7 +448,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                     {
                         string outputNewFileName = Path.GetFileNameWithoutExtension(FileName) + i.ToString() +
                                                    Path.GetExtension(FileName);
-                        outputFinal = Path.Combine(folder, outputNewFileName);
+                        outputFinal = Path.Combine(folder, Path.GetDirectoryName(FileName), outputNewFileName);
                         i++;
                     } while (File.Exists(outputFinal));
                 }
@@ -550,7 +550,7 @@ namespace RalteZo.Utilities.AppDomainUtils
                     return Serializer.DeserializeXml(oSerializationClass, path);
                 return null;
             }
-            catch( Exception ex)
+            catch( Exception ex) when (catchExceptions)
             {
                 return null;
             }
@@ -574,13 +574,9 @@ namespace RalteZo.Utilities.AppDomainUtils
         /// <param name="pathNew">new File name</param>
         public static void RenameFile(string pathOld, string pathNew)
         {
-            try
-            {
-                string pathOldReal = ApplicationData.GetFileName(pathOld, false);
-                string pathNewReal = ApplicationData.GetFileName(pathNew, true);
-                File.Copy(pathOldReal, pathNewReal); File.Delete(pathOldReal);
-            }
-            catch (Exception ex) { }
+            string pathOldReal = ApplicationData.GetFileName(pathOld, false);
+            string pathNewReal = ApplicationData.GetFileName(pathNew, true);
+            File.Copy(pathOldReal, pathNewReal); File.Delete(pathOldReal);
         }
 
         public static void SerializeXmlWithPath(object oSerializationObject, string fullPath)

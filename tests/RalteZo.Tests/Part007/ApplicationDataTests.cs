@@ -51,12 +51,14 @@ public class ApplicationDataTests : Part007Test
     public void AnExistingFileIsKeptDeletedOrGivenTheNextFreeIndex(FileExistsAction action, string expected, bool kept)
     {
         string folder = Path.Combine(Temp, "G");
+        // The indexed name stays in the file name's own subfolder.
+        foreach (string sub in new[] { "", "S" })
         foreach (var (dir, get) in new (string, Func<string>)[]
         {
-            (Path.Combine(AppData, "RalteZo", "Tools"), () => GetFileName("f.xml", action)),
-            (Path.Combine(AppData, "RalteZo"), () => GetFileNameInToolsFolder("f.xml", action)),
-            (folder, () => GetFileNameInFolder("f.xml", folder, action)),
-            (folder, () => GetFullPath(folder, "f.xml", action)),
+            (Path.Combine(AppData, "RalteZo", "Tools", sub), () => GetFileName(Path.Combine(sub, "f.xml"), action)),
+            (Path.Combine(AppData, "RalteZo", sub), () => GetFileNameInToolsFolder(Path.Combine(sub, "f.xml"), action)),
+            (Path.Combine(folder, sub), () => GetFileNameInFolder(Path.Combine(sub, "f.xml"), folder, action)),
+            (Path.Combine(folder, sub), () => GetFullPath(folder, Path.Combine(sub, "f.xml"), action)),
         })
         {
             Directory.CreateDirectory(dir);
