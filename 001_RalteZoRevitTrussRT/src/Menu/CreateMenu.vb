@@ -28,8 +28,8 @@ Friend Class CreateMenu
 
     ''' <summary>
     ''' Builds the whole panel in memory and hands it to MenuCreator only at the very end. An
-    ''' exception anywhere in the Try is swallowed, so the add-in then shows no panel and reports no
-    ''' error.
+    ''' exception anywhere in the Try is logged by the exception handler, and the add-in then shows
+    ''' no panel.
     ''' </summary>
     Public Shared Sub Create(application As Autodesk.Revit.UI.UIControlledApplication)
         ' Only Product values 0, 1 and 3 get a panel. Any other value returns before the language
@@ -168,7 +168,7 @@ Friend Class CreateMenu
 
 
             trusses.Items.Add(New Ac.Revit.Menu.Separator())
-            trusses.Items.Add(New Ac.Revit.Menu.Command(GetType(TrimExtendTruss).FullName, "Trimm\\Extend Truss", assemblyPath, GetType(TrimExtendTruss).FullName, My.Resources.Resources.icon_16x16_CopeTrussElements))
+            trusses.Items.Add(New Ac.Revit.Menu.Command(GetType(TrimExtendTruss).FullName, "Trimm\Extend Truss", assemblyPath, GetType(TrimExtendTruss).FullName, My.Resources.Resources.icon_16x16_CopeTrussElements))
 
             trusses.Items.Add(New Ac.Revit.Menu.Separator())
             trusses.Items.Add(New Ac.Revit.Menu.Command(GetType(UpdateMultiPanelTruss).FullName, "Update Roof/Floor Truss", assemblyPath, GetType(UpdateMultiPanelTruss).FullName, My.Resources.Resources.icon_16x16_ChangeUpdateTruss))
@@ -270,6 +270,7 @@ Friend Class CreateMenu
             MenuCreator.Create(application, panel, tabName)
 
         Catch ex As System.Exception
+            Ac.Mui.MuiExceptionHandler.HandleException(ex)
         End Try
 
     End Sub
