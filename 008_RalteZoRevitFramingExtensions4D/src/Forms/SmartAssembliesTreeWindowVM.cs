@@ -52,8 +52,6 @@ namespace RalteZo.Revit.FramingExtensions4D.Forms
 
             _sas.VisibilityMainElement.PropertyChanged += _sas.VisibilityMainElement.SettingsChangeed;
 
-            _sas.VisibilityMainElement.PropertyChanged += _sas.VisibilityMainElement.SettingsChangeed;
-
             _sas.MainElementSplitOnEquality.PropertyChanged += SettingsChangeed;
             // Only entries already in Priority get the handler; entries added later raise nothing
             // here.

@@ -118,8 +118,8 @@ namespace RalteZo.Revit.FramingExtensions4D.Forms
                 _nogging.PreviewResourceImage = "Bridging";
                 _nogging2.ResourceImage = "pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\Resources\\Images\\Tree\\Bridging.png";
                 _nogging2.TAG = "Nogging";
+                _nogging2.PreviewResourceImage = "Bridging";
             }
-            _nogging2.PreviewResourceImage = "Bridging";
             if (ft != FrameHostType.WallFrame)
             {
                 var addition = ft.ToString();
@@ -667,6 +667,8 @@ namespace RalteZo.Revit.FramingExtensions4D.Forms
                 case ConfigurationType.Wood:
                     if (Ft != FrameHostType.WallFrame)
                         head = "Floor";
+                    if (Ft == FrameHostType.RoofFrame)
+                        head = "Roof";
                     break;
             }
            

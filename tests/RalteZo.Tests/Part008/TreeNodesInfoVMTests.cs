@@ -152,7 +152,7 @@ public class TreeNodesInfoVMTests : IDisposable
     [InlineData("wall", "WindowFraming", StudType.BottomCripleStud, "WindowFraming_Bottom_Cripple_Studs")]
     [InlineData("log", "WindowFraming", StudType.WallEndFEnd, "LogOpeningFrame")]
     [InlineData("floor", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
-    [InlineData("roof", "DoorFraming", StudType.KingStud, "FloorDoorFraming_King_Studs")]
+    [InlineData("roof", "DoorFraming", StudType.KingStud, "RoofDoorFraming_King_Studs")]
     [InlineData("floor", "DoorFraming", StudType.SillStud, "FloorWindowFraming_Sill")]
     [InlineData("floor", "DoorFraming", StudType.BottomCripleStud, "FloorDoorFraming")]
     [InlineData("log", "Bottom_Plate_Cut", StudType.BottomStud, "LogWallFraming_Bottom_Plate_Cut")]

@@ -152,7 +152,9 @@ namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.ParamDictionarie
 
         public VisibilityVM GetCopy()
         {
-            return (VisibilityVM)this.MemberwiseClone();
+            var copy = (VisibilityVM)this.MemberwiseClone();
+            copy.PropertyChanged = null;
+            return copy;
         }
     }
 }

@@ -2,6 +2,7 @@ using Autodesk.Revit.DB;
 using Autodesk.Revit.DB.Structure;
 using System;
 using System.Drawing;
+using System.Runtime.InteropServices;
 using System.Windows;
 using System.Windows.Interop;
 using System.Windows.Media.Imaging;
@@ -12,6 +13,9 @@ namespace Ac.Revit.Framing4D.UI.ViewModels
 {
     public class HostObjAttributesInfoExtended : HostObjAttributesInfoBase
     {
+        [DllImport("gdi32.dll")]
+        private static extern bool DeleteObject(IntPtr hObject);
+
         [XmlIgnore]
         public BitmapSource? PreviewImage { get; set; }
         [XmlIgnore]
@@ -35,10 +39,14 @@ namespace Ac.Revit.Framing4D.UI.ViewModels
         {
             CurtainWallCenterlineIsInCoreLayer = curtainWallCenterlineIsInCoreLayer;
             FrameHostType = frameHostType;
-            var image = frameHostType.GetPreviewImage(new System.Drawing.Size(256, 256));
+            using var image = frameHostType.GetPreviewImage(new System.Drawing.Size(256, 256));
             if (image != null)
-                PreviewImage = Imaging.CreateBitmapSourceFromHBitmap(image.GetHbitmap(),
+            {
+                var hBitmap = image.GetHbitmap();
+                PreviewImage = Imaging.CreateBitmapSourceFromHBitmap(hBitmap,
                     IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromWidthAndHeight(32, 32));
+                DeleteObject(hBitmap);
+            }
         }
     }
 }
