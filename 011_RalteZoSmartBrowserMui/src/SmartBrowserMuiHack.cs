@@ -2,5 +2,5 @@ namespace RalteZo.SmartBrowser.Mui;
 
 public class SmartBrowserMuiHack
 {
-    public SmartBrowserMuiHack() { return; }
+    public SmartBrowserMuiHack() { }
 }
