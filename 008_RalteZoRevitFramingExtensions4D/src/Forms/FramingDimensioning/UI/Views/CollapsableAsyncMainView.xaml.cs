@@ -83,18 +83,18 @@ public partial class CollapsableAsyncMainView : Window
     /// <param name="e"></param>
     protected void OnWindowSizeChanged(object sender, SizeChangedEventArgs e)
     {
-        var height = e.NewSize.Width;
-        var prevHeight = e.PreviousSize.Width;
+        var width = e.NewSize.Width;
+        var prevWidth = e.PreviousSize.Width;
 
         //Si esta en el inicio
-        if (_widthOnStart == 0 && prevHeight != 0)
+        if (_widthOnStart == 0 && prevWidth != 0)
         {
-            _widthOnStart = height;
+            _widthOnStart = width;
 
             SizeToContent = SizeToContent.Height;
 
             //Ajustar al ancho inicial
-            Width = height;
+            Width = width;
 
             //Colapsar las vistas al inicio
             if (_startCollapsed)
