@@ -65,7 +65,7 @@ public partial class CollapsableAsyncMainView : Window
     private void SetWindowSharpCorners(IntPtr hwnd)
     {
         var pref = DwmWindowCornerPreference.DWMWCP_DONOTROUND;
-        var result = DwmSetWindowAttribute(hwnd, 33, ref pref, Marshal.SizeOf<int>());
+        DwmSetWindowAttribute(hwnd, 33, ref pref, Marshal.SizeOf<int>());
     }
 
     private void OnCloseClick(object sender, RoutedEventArgs e)
