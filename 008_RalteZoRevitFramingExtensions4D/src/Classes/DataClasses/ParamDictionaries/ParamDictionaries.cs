@@ -59,7 +59,7 @@ namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.ParamDictionarie
         private bool _front = true;
         private bool _side = true;
         private bool _back;
-        private bool _isMainGeomentryFrontEnabled = true;
+        private bool _isMainGeomentryFrontReadOnly = true;
         public VisibilityVM()
         {
 
@@ -115,11 +115,11 @@ namespace RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.ParamDictionarie
         {
             get
             {
-                return _isMainGeomentryFrontEnabled;
+                return _isMainGeomentryFrontReadOnly;
             }
             set
             {
-                _isMainGeomentryFrontEnabled = value;
+                _isMainGeomentryFrontReadOnly = value;
                 OnPropertyChanged(nameof(IsMainGeomentryFrontReadOnly));
             }
         }
