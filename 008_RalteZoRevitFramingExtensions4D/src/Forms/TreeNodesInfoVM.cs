@@ -790,22 +790,22 @@ namespace RalteZo.Revit.FramingExtensions4D.Forms
                                         {
                                             try
                                             {
-                                                foreach (var item2 in doubleTabs.RuleParameters)
+                                                foreach (var ruleParameter in doubleTabs.RuleParameters)
                                                 {
-                                                    if (item2.ValueObject is ObservableCollectionEx<RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.DefaultConfig.IRuleParameterExtendedProvider> subNames)
+                                                    if (ruleParameter.ValueObject is ObservableCollectionEx<RalteZo.Revit.FramingExtensions4D.Classes.DataClasses.DefaultConfig.IRuleParameterExtendedProvider> subNames)
                                                     {
-                                                        foreach (var item3 in subNames)
+                                                        foreach (var innerProvider in subNames)
                                                         {
-                                                            if (item3 != null && item3.TAG != "CustomHeaderSill"
-                                                            && item3.TAG != "CustomDisplayName")
+                                                            if (innerProvider != null && innerProvider.TAG != "CustomHeaderSill"
+                                                            && innerProvider.TAG != "CustomDisplayName")
                                                             {
-                                                                string tabname = GetTabName(Ct, item3.TAG, item3.GroupName, item3.StudsType, mt);
-                                                                if (item3 is Classes.DataClasses.DefaultConfig.ViewModel.NoggingInfoVM noggingItem)
-                                                                    item3.DisplayName = tabname +
+                                                                string tabname = GetTabName(Ct, innerProvider.TAG, innerProvider.GroupName, innerProvider.StudsType, mt);
+                                                                if (innerProvider is Classes.DataClasses.DefaultConfig.ViewModel.NoggingInfoVM noggingItem)
+                                                                    innerProvider.DisplayName = tabname +
                                                                         Classes.DataClasses.DefaultConfig.ViewModel.NoggingInfoVM.GetRomanNumberFromIndexSkipFirst(noggingItem.Index);
-                                                                else if (item3 is Classes.DataClasses.DefaultConfig.ViewModel.Noggings.NoggingBlockVm blockItem2)
-                                                                    item3.DisplayName = tabname + blockItem2.GetIndexString();
-                                                                else item3.DisplayName = tabname;
+                                                                else if (innerProvider is Classes.DataClasses.DefaultConfig.ViewModel.Noggings.NoggingBlockVm blockItem2)
+                                                                    innerProvider.DisplayName = tabname + blockItem2.GetIndexString();
+                                                                else innerProvider.DisplayName = tabname;
                                                             }
                                                         }
                                                     }
@@ -829,9 +829,9 @@ namespace RalteZo.Revit.FramingExtensions4D.Forms
             {
                 if(st != Classes.Mark.StudType.INVALID)
                 {
-                    string t= Classes.Mark.StudTypeUtilities.GetEnumName(st, ct, mt, tabTag);
-                    if( ! string.IsNullOrWhiteSpace(t))
-                        return t;
+                    string tabName= Classes.Mark.StudTypeUtilities.GetEnumName(st, ct, mt, tabTag);
+                    if( ! string.IsNullOrWhiteSpace(tabName))
+                        return tabName;
                 }
             }catch { }
             return defaultValue;
