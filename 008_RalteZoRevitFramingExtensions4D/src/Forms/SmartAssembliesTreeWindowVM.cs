@@ -110,22 +110,22 @@ namespace RalteZo.Revit.FramingExtensions4D.Forms
             TreeNodes.Add(GeometrySmartTree);
 
             var DimensionPriorityTabProvider = new DimensionPriorityTabProvider();
-            TreeViewNodeProvider s;
-            TreeNodes.Add(s = new TreeViewNodeProvider("Dimensioning Priority & Notes", new ObservableCollectionEx<ITreeViewTabProvider>()
+            TreeViewNodeProvider node;
+            TreeNodes.Add(node = new TreeViewNodeProvider("Dimensioning Priority & Notes", new ObservableCollectionEx<ITreeViewTabProvider>()
             {
                 DimensionPriorityTabProvider
             }, "DimPriority"));
 
-            s.ImageResourceName = $"pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\Resources\\Images\\SM\\Tree\\DimensioningPriority.png";
+            node.ImageResourceName = $"pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\Resources\\Images\\SM\\Tree\\DimensioningPriority.png";
 
 
             var NotePositioningTabProvider = new NotePositioningTabProvider();
-            TreeNodes.Add( s= new TreeViewNodeProvider("Note Positioning", new ObservableCollectionEx<ITreeViewTabProvider>()
+            TreeNodes.Add( node= new TreeViewNodeProvider("Note Positioning", new ObservableCollectionEx<ITreeViewTabProvider>()
             {
                 NotePositioningTabProvider
             }, "DimPriority"));
 
-            s.ImageResourceName = $"pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\Resources\\Images\\SM\\Tree\\NotePositioning.png";
+            node.ImageResourceName = $"pack://application:,,,/RalteZo.Revit.FramingExtensions4D;component\\Forms\\Resources\\Images\\SM\\Tree\\NotePositioning.png";
 
 
             // The handler ignores both arguments, so this call simply sets every tab picture from
