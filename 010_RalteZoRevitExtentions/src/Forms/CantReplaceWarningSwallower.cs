@@ -7,8 +7,6 @@ public class CantReplaceWarningSwallower : IFailuresPreprocessor
 {
     public FailureProcessingResult PreprocessFailures(FailuresAccessor failuresAccessor)
     {
-        List<FailureResolutionType> list = [];
-        List<FailureMessageAccessor> list2 = [];
         IList<FailureMessageAccessor> failureMessages = failuresAccessor.GetFailureMessages();
         _ = failuresAccessor.GetTransactionName();
         foreach (FailureMessageAccessor item in failureMessages)
