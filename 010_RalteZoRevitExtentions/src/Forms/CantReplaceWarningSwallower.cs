@@ -8,12 +8,12 @@ public class CantReplaceWarningSwallower : IFailuresPreprocessor
     public FailureProcessingResult PreprocessFailures(FailuresAccessor failuresAccessor)
     {
         IList<FailureMessageAccessor> failureMessages = failuresAccessor.GetFailureMessages();
-        _ = failuresAccessor.GetTransactionName();
+        failuresAccessor.GetTransactionName();
         foreach (FailureMessageAccessor item in failureMessages)
         {
             if (failuresAccessor.GetAttemptedResolutionTypes(item).Count >= 3)
             {
-                _ = TaskDialog.Show("Error", "Cannot resolve failures - transaction will be rolled back.");
+                TaskDialog.Show("Error", "Cannot resolve failures - transaction will be rolled back.");
                 return FailureProcessingResult.ProceedWithRollBack;
             }
             if (item.GetFailureDefinitionId() == BuiltInFailures.FamilyFailures.CannotMakeTypeCB)
