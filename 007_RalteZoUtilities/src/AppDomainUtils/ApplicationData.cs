@@ -55,8 +55,7 @@ namespace RalteZo.Utilities.AppDomainUtils
             string applicationData = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData);
             string product = Properties.Resources.ApplicationData_ProductG73;
             product = ConfigAppDomain.GetValue("ApplicationData_ProductG73",product);
-            string tool = toolName;
-            string newFolder = Path.Combine(product, tool);
+            string newFolder = Path.Combine(product, toolName);
             string outputProductFolder = Path.Combine(applicationData, newFolder);
             if (createIfNotExist && !InputOutputUtilities.DirectoryExists(outputProductFolder))
                 InputOutputUtilities.CreateDirectory(outputProductFolder);
